@@ -188,11 +188,67 @@ Public Class GLMismatch
         Me.Close()
     End Sub
 
-    Private Sub CompanyProfileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompanyProfileToolStripMenuItem.Click
+    Private Function NoData() As Boolean
         If DataGridView1.Rows.Count <= 0 Then
             MsgBox("No Data Exist to Export!")
-            Exit Sub
+            Return True
         End If
+        Return False
+    End Function
+
+    ' Asks where to write the report; "" when the user cancels.
+    Private Function AskFile(ByVal sFilter As String, ByVal sName As String) As String
+        Dim dlg As New SaveFileDialog
+        dlg.Filter = sFilter
+        dlg.FileName = sName
+        If dlg.ShowDialog() <> DialogResult.OK Then Return ""
+        Return dlg.FileName
+    End Function
+
+    Private Function ReportHeading() As String
+        Return sCompName + vbCrLf + sMenudesc + vbCrLf + "From " + Format(mdatefm, datefm.CustomFormat) + " To " + Format(mdateto, dateto.CustomFormat)
+    End Function
+
+    Private Sub CompanyProfileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompanyProfileToolStripMenuItem.Click
+        If NoData() Then Exit Sub
+        Dim sFile As String = AskFile("Excel files (*.xlsx)|*.xlsx", "GLMismatch.xlsx")
+        If sFile = "" Then Exit Sub
+        Using wb As New ClosedXML.Excel.XLWorkbook
+            Dim ws As ClosedXML.Excel.IXLWorksheet = wb.Worksheets.Add("GLMismatch")
+            For c As Integer = 0 To DataGridView1.Columns.Count - 1
+                ws.Cell(1, c + 1).Value = DataGridView1.Columns(c).HeaderText
+                For Each row As DataGridViewRow In DataGridView1.Rows
+                    If Not row.IsNewRow Then ws.Cell(row.Index + 2, c + 1).Value = row.Cells(c).Value
+                Next
+            Next
+            wb.SaveAs(sFile)
+        End Using
+        MsgBox("Exported to " + sFile)
+    End Sub
+
+    Private Sub BranchLocationsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BranchLocationsToolStripMenuItem.Click
+        If NoData() Then Exit Sub
+        Dim sFile As String = AskFile("PDF files (*.pdf)|*.pdf", "GLMismatch.pdf")
+        If sFile = "" Then Exit Sub
+        Dim doc As New iTextSharp.text.Document(iTextSharp.text.PageSize.A4.Rotate())
+        iTextSharp.text.pdf.PdfWriter.GetInstance(doc, New IO.FileStream(sFile, IO.FileMode.Create))
+        doc.Open()
+        doc.Add(New iTextSharp.text.Paragraph(ReportHeading()))
+        Dim tbl As New iTextSharp.text.pdf.PdfPTable(DataGridView1.Columns.Count)
+        tbl.SpacingBefore = 10
+        For Each col As DataGridViewColumn In DataGridView1.Columns
+            tbl.AddCell(col.HeaderText)
+        Next
+        For Each row As DataGridViewRow In DataGridView1.Rows
+            If Not row.IsNewRow Then
+                For Each cell As DataGridViewCell In row.Cells
+                    tbl.AddCell(CStr(cell.FormattedValue))
+                Next
+            End If
+        Next
+        doc.Add(tbl)
+        doc.Close()
+        MsgBox("Exported to " + sFile)
     End Sub
 
     Private Sub ExitToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem2.Click

@@ -27,3 +27,39 @@ Module Session
         getdata(dsnCompType, dsnCompStr, "insert into " + table + " values (1,?,'JV',?,?,?,?)", vochdate, vochno, debit, credit, iscancel)
     End Sub
 End Module
+
+' Answers, from a timer, the dialogs that click opens: a file dialog is given sFile and saved, any
+' other dialog is closed. Returns the texts of the message boxes that it closed.
+Module Dialogs
+    Function Answer(ByVal click As Action, Optional ByVal sFile As String = "") As List(Of String)
+        Dim messages As New List(Of String)
+        Dim t As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler t.Tick, Sub()
+                               For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If Not frm.Modal Then Continue For
+                                   Dim ctls As List(Of Control) = AllControls(frm)
+                                   Dim fileName As Control = ctls.FindLast(Function(c) c.GetType() Is GetType(ComboBox))
+                                   If fileName IsNot Nothing Then
+                                       fileName.Text = sFile
+                                       CType(ctls.Find(Function(c) c.Text = "Save"), Button).PerformClick()
+                                   Else
+                                       Dim box As Reflection.FieldInfo = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                       If box IsNot Nothing Then messages.Add(box.GetValue(frm))
+                                       frm.Close()
+                                   End If
+                               Next
+                           End Sub
+        click()
+        t.Stop()
+        Return messages
+    End Function
+
+    Function AllControls(ByVal parent As Control) As List(Of Control)
+        Dim all As New List(Of Control)
+        For Each c As Control In parent.Controls
+            all.Add(c)
+            all.AddRange(AllControls(c))
+        Next
+        Return all
+    End Function
+End Module
