@@ -7,6 +7,8 @@ Public Class GLMismatch
     Dim AlowEdt As Boolean
     Dim AlowDel As Boolean
     Dim AlowPrnt As Boolean
+    Friend WithEvents PrintDoc As New PrintDocument
+    Dim PrintRow As Integer
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, _
                ByVal keyData As System.Windows.Forms.Keys) As Boolean
@@ -249,6 +251,54 @@ Public Class GLMismatch
         doc.Add(tbl)
         doc.Close()
         MsgBox("Exported to " + sFile)
+    End Sub
+
+    Private Function CanPrint() As Boolean
+        If NoData() Then Return False
+        If Not AlowPrnt Then MsgBox("You are not allowed to print!")
+        Return AlowPrnt
+    End Function
+
+    Private Sub UsersManagementToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UsersManagementToolStripMenuItem.Click
+        If Not CanPrint() Then Exit Sub
+        Dim dlg As New PrintPreviewDialog
+        dlg.Document = PrintDoc
+        dlg.ShowDialog()
+    End Sub
+
+    Private Sub UserAccountsRestrictionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UserAccountsRestrictionToolStripMenuItem.Click
+        If CanPrint() Then PrintDoc.Print()
+    End Sub
+
+    Private Sub PrintDoc_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles PrintDoc.BeginPrint
+        PrintRow = 0
+        PrintDoc.DefaultPageSettings.Landscape = True
+    End Sub
+
+    ' Draws the heading and the column headers, then as many voucher rows as fit on the page.
+    Private Sub PrintDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDoc.PrintPage
+        Dim fnt As Font = DataGridView1.Font
+        Dim bold As New Font(fnt, FontStyle.Bold)
+        Dim h As Single = bold.GetHeight(e.Graphics)
+        Dim x As Single = e.MarginBounds.Left
+        Dim y As Single = e.MarginBounds.Top
+        e.Graphics.DrawString(ReportHeading(), bold, Brushes.Black, x, y)
+        y += 4 * h
+        For Each col As DataGridViewColumn In DataGridView1.Columns
+            e.Graphics.DrawString(col.HeaderText, bold, Brushes.Black, x, y)
+            x += col.Width
+        Next
+        y += h
+        Do While PrintRow < DataGridView1.Rows.Count AndAlso Not DataGridView1.Rows(PrintRow).IsNewRow AndAlso y + h <= e.MarginBounds.Bottom
+            x = e.MarginBounds.Left
+            For Each cell As DataGridViewCell In DataGridView1.Rows(PrintRow).Cells
+                e.Graphics.DrawString(CStr(cell.FormattedValue), fnt, Brushes.Black, x, y)
+                x += cell.OwningColumn.Width
+            Next
+            y += h
+            PrintRow += 1
+        Loop
+        e.HasMorePages = PrintRow < DataGridView1.Rows.Count AndAlso Not DataGridView1.Rows(PrintRow).IsNewRow
     End Sub
 
     Private Sub ExitToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem2.Click
