@@ -207,6 +207,11 @@ Public Class GLMismatch
         Return dlg.FileName
     End Function
 
+    ' The grid's voucher rows, without its empty new row.
+    Private Function VoucherRows() As List(Of DataGridViewRow)
+        Return DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(row) Not row.IsNewRow).ToList()
+    End Function
+
     Private Function ReportHeading() As String
         Return sCompName + vbCrLf + sMenudesc + vbCrLf + "From " + Format(mdatefm, datefm.CustomFormat) + " To " + Format(mdateto, dateto.CustomFormat)
     End Function
@@ -219,8 +224,8 @@ Public Class GLMismatch
             Dim ws As ClosedXML.Excel.IXLWorksheet = wb.Worksheets.Add("GLMismatch")
             For c As Integer = 0 To DataGridView1.Columns.Count - 1
                 ws.Cell(1, c + 1).Value = DataGridView1.Columns(c).HeaderText
-                For Each row As DataGridViewRow In DataGridView1.Rows
-                    If Not row.IsNewRow Then ws.Cell(row.Index + 2, c + 1).Value = row.Cells(c).Value
+                For Each row As DataGridViewRow In VoucherRows()
+                    ws.Cell(row.Index + 2, c + 1).Value = row.Cells(c).Value
                 Next
             Next
             wb.SaveAs(sFile)
@@ -241,12 +246,10 @@ Public Class GLMismatch
         For Each col As DataGridViewColumn In DataGridView1.Columns
             tbl.AddCell(col.HeaderText)
         Next
-        For Each row As DataGridViewRow In DataGridView1.Rows
-            If Not row.IsNewRow Then
-                For Each cell As DataGridViewCell In row.Cells
-                    tbl.AddCell(CStr(cell.FormattedValue))
-                Next
-            End If
+        For Each row As DataGridViewRow In VoucherRows()
+            For Each cell As DataGridViewCell In row.Cells
+                tbl.AddCell(CStr(cell.FormattedValue))
+            Next
         Next
         doc.Add(tbl)
         doc.Close()
@@ -277,6 +280,7 @@ Public Class GLMismatch
 
     ' Draws the heading and the column headers, then as many voucher rows as fit on the page.
     Private Sub PrintDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDoc.PrintPage
+        Dim rows As List(Of DataGridViewRow) = VoucherRows()
         Dim fnt As Font = DataGridView1.Font
         Dim bold As New Font(fnt, FontStyle.Bold)
         Dim h As Single = bold.GetHeight(e.Graphics)
@@ -289,16 +293,16 @@ Public Class GLMismatch
             x += col.Width
         Next
         y += h
-        Do While PrintRow < DataGridView1.Rows.Count AndAlso Not DataGridView1.Rows(PrintRow).IsNewRow AndAlso y + h <= e.MarginBounds.Bottom
+        Do While PrintRow < rows.Count AndAlso y + h <= e.MarginBounds.Bottom
             x = e.MarginBounds.Left
-            For Each cell As DataGridViewCell In DataGridView1.Rows(PrintRow).Cells
+            For Each cell As DataGridViewCell In rows(PrintRow).Cells
                 e.Graphics.DrawString(CStr(cell.FormattedValue), fnt, Brushes.Black, x, y)
                 x += cell.OwningColumn.Width
             Next
             y += h
             PrintRow += 1
         Loop
-        e.HasMorePages = PrintRow < DataGridView1.Rows.Count AndAlso Not DataGridView1.Rows(PrintRow).IsNewRow
+        e.HasMorePages = PrintRow < rows.Count
     End Sub
 
     Private Sub ExitToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem2.Click
