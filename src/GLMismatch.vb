@@ -216,7 +216,7 @@ Public Class GLMismatch
         Return sCompName + vbCrLf + sMenudesc + vbCrLf + "From " + Format(mdatefm, datefm.CustomFormat) + " To " + Format(mdateto, dateto.CustomFormat)
     End Function
 
-    Private Sub CompanyProfileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompanyProfileToolStripMenuItem.Click
+    Private Sub ExportToExcelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToExcelToolStripMenuItem.Click
         If NoData() Then Exit Sub
         Dim sFile As String = AskFile("Excel files (*.xlsx)|*.xlsx", "GLMismatch.xlsx")
         If sFile = "" Then Exit Sub
@@ -233,7 +233,7 @@ Public Class GLMismatch
         MsgBox("Exported to " + sFile)
     End Sub
 
-    Private Sub BranchLocationsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BranchLocationsToolStripMenuItem.Click
+    Private Sub ExportToPDFToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToPDFToolStripMenuItem.Click
         If NoData() Then Exit Sub
         Dim sFile As String = AskFile("PDF files (*.pdf)|*.pdf", "GLMismatch.pdf")
         If sFile = "" Then Exit Sub
@@ -262,14 +262,14 @@ Public Class GLMismatch
         Return AlowPrnt
     End Function
 
-    Private Sub UsersManagementToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UsersManagementToolStripMenuItem.Click
+    Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
         If Not CanPrint() Then Exit Sub
         Dim dlg As New PrintPreviewDialog
         dlg.Document = PrintDoc
         dlg.ShowDialog()
     End Sub
 
-    Private Sub UserAccountsRestrictionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UserAccountsRestrictionToolStripMenuItem.Click
+    Private Sub PrintToPrinterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToPrinterToolStripMenuItem.Click
         If CanPrint() Then PrintDoc.Print()
     End Sub
 

@@ -11,7 +11,7 @@ Public Class ExportTests
     Sub ExportToExcelWritesTheRows()
         Dim f As GLMismatch = RefreshedForm()
         Dim sFile As String = IO.Path.Combine(sStartupPath, "report.xlsx")
-        Dim messages As List(Of String) = Answer(Sub() f.CompanyProfileToolStripMenuItem.PerformClick(), sFile)
+        Dim messages As List(Of String) = Answer(Sub() f.ExportToExcelToolStripMenuItem.PerformClick(), sFile)
         Assert.Equal({"Exported to " + sFile}, messages)
         Using wb As New ClosedXML.Excel.XLWorkbook(sFile)
             Dim ws As ClosedXML.Excel.IXLWorksheet = wb.Worksheet(1)
@@ -26,7 +26,7 @@ Public Class ExportTests
     Sub ExportToPdfWritesTheRows()
         Dim f As GLMismatch = RefreshedForm()
         Dim sFile As String = IO.Path.Combine(sStartupPath, "report.pdf")
-        Answer(Sub() f.BranchLocationsToolStripMenuItem.PerformClick(), sFile)
+        Answer(Sub() f.ExportToPDFToolStripMenuItem.PerformClick(), sFile)
         Dim text As String = PdfText(sFile)
         Assert.Contains("Test Company", text)
         Assert.Matches("ODD-1[\s\S]*300.00[\s\S]*ODD-2[\s\S]*-250.00", text)
@@ -36,7 +36,7 @@ Public Class ExportTests
     <Fact>
     Sub ExportOfAnEmptyGridSaysSo()
         Dim f As GLMismatch = OpenForm()
-        Assert.Equal({"No Data Exist to Export!"}, Answer(Sub() f.CompanyProfileToolStripMenuItem.PerformClick()))
+        Assert.Equal({"No Data Exist to Export!"}, Answer(Sub() f.ExportToExcelToolStripMenuItem.PerformClick()))
         f.Close()
     End Sub
 

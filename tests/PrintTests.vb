@@ -13,7 +13,7 @@ Public Class PrintTests
         Dim f As GLMismatch = RefreshedForm("1111", 60)
         Dim pages As Integer
         AddHandler f.PrintDoc.PrintPage, Sub(s, e) pages += 1
-        Assert.Empty(Answer(Sub() f.UsersManagementToolStripMenuItem.PerformClick()))
+        Assert.Empty(Answer(Sub() f.PrintPreviewToolStripMenuItem.PerformClick()))
         Assert.True(pages > 1)
         f.Close()
     End Sub
@@ -23,7 +23,7 @@ Public Class PrintTests
         Dim f As GLMismatch = RefreshedForm("1111", 2)
         Dim folder As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Dim before As Date = Date.Now.AddSeconds(-1)
-        f.UserAccountsRestrictionToolStripMenuItem.PerformClick()
+        f.PrintToPrinterToolStripMenuItem.PerformClick()
         Dim printed As IO.FileInfo = Nothing
         For i As Integer = 1 To 120
             Threading.Thread.Sleep(500)
@@ -42,8 +42,8 @@ Public Class PrintTests
         Dim f As GLMismatch = RefreshedForm("1110", 2)
         Dim pages As Integer
         AddHandler f.PrintDoc.PrintPage, Sub(s, e) pages += 1
-        Assert.Equal({"You are not allowed to print!"}, Answer(Sub() f.UsersManagementToolStripMenuItem.PerformClick()))
-        Assert.Equal({"You are not allowed to print!"}, Answer(Sub() f.UserAccountsRestrictionToolStripMenuItem.PerformClick()))
+        Assert.Equal({"You are not allowed to print!"}, Answer(Sub() f.PrintPreviewToolStripMenuItem.PerformClick()))
+        Assert.Equal({"You are not allowed to print!"}, Answer(Sub() f.PrintToPrinterToolStripMenuItem.PerformClick()))
         Assert.Equal(0, pages)
         f.Close()
     End Sub
