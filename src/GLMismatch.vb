@@ -186,7 +186,7 @@ Public Class GLMismatch
         End If
     End Sub
 
-    Private Sub cmdCan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExt.Click
+    Private Sub cmdExt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExt.Click
         Me.Close()
     End Sub
 
