@@ -19,7 +19,7 @@ Public Class GLMismatch
         Select Case keyPressed
             Case Keys.Enter
                 ' Type names are compared in upper case, so "Checkbox" still matches CheckBox.
-                Select Case ActiveControl.GetType().Name.Trim.ToString.ToUpper
+                Select Case ActiveControl.GetType().Name.ToUpper
                     Case "NumericUpDown".ToUpper
                         System.Windows.Forms.SendKeys.Send("{tab}")
                         IsHandled = True
@@ -38,7 +38,7 @@ Public Class GLMismatch
                     Case "Checkbox".ToUpper
                         System.Windows.Forms.SendKeys.Send("{tab}")
                         IsHandled = True
-                    Case ("TabControl").ToUpper
+                    Case "TabControl".ToUpper
                         System.Windows.Forms.SendKeys.Send("{tab}")
                         IsHandled = True
                     Case "Splitcontainer".ToUpper
