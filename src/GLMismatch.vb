@@ -61,8 +61,7 @@ Public Class GLMismatch
         ' If the assembly file is not in sComponentPath, the caption ends with "Ver. " and no
         ' number.
         If IO.File.Exists(sComponentPath + "\" + sFile) Then
-            Dim v1 As Object = FileVersionInfo.GetVersionInfo(sComponentPath + "\" + sFile)
-            RepCaption = v1.FileVersion.ToString
+            RepCaption = FileVersionInfo.GetVersionInfo(sComponentPath + "\" + sFile).FileVersion
         End If
         Me.Text = sMenudesc + " @ " + sCompName + " (" + sUserId + ") Ver. " + RepCaption
         ' sAccess holds one flag per position: add, edit, delete, print. Any position that is not
