@@ -134,7 +134,6 @@ Public Class GLMismatch
         mQuery += "group by dt.brancode,dt.vochdate,dt.vochtype,dt.vochno "
         mQuery += "having sum(Debit)<>sum(Credit)  "
         mQuery += "order by dt.brancode,dt.vochdate,dt.vochtype,dt.vochno  "
-        Dt = New DataTable("GLMisMatch")
         Dt = getdata(dsnCompType, dsnCompStr, mQuery)
         DataGridView1.DataSource = Dt.DefaultView
         SetupGridView()
