@@ -220,9 +220,10 @@ Public Class GLMismatch
         If sFile = "" Then Exit Sub
         Using wb As New ClosedXML.Excel.XLWorkbook
             Dim ws As ClosedXML.Excel.IXLWorksheet = wb.Worksheets.Add("GLMismatch")
+            Dim rows As List(Of DataGridViewRow) = VoucherRows()
             For c As Integer = 0 To DataGridView1.Columns.Count - 1
                 ws.Cell(1, c + 1).Value = DataGridView1.Columns(c).HeaderText
-                For Each row As DataGridViewRow In VoucherRows()
+                For Each row As DataGridViewRow In rows
                     ws.Cell(row.Index + 2, c + 1).Value = row.Cells(c).Value
                 Next
             Next
